@@ -1,0 +1,42 @@
+namespace announcements
+{
+    using System;
+    using System.Web;
+    using System.Web.SessionState;
+
+    public partial class Global : System.Web.HttpApplication
+    {
+        public Global()
+        {
+            InitializeComponent();
+        }
+
+        public void Application_Start(Object sender, EventArgs e)
+        {
+        }
+
+        public void Session_Start(Object sender, EventArgs e)
+        {
+        }
+
+        public void Application_BeginRequest(Object sender, EventArgs e)
+        {
+        }
+
+        public void Application_AuthenticateRequest(Object sender, EventArgs e)
+        {
+        }
+
+        public void Application_Error(Object sender, EventArgs e)
+        {
+        }
+
+        public void Session_End(Object sender, EventArgs e)
+        {
+        }
+
+        public void Application_End(Object sender, EventArgs e)
+        {
+        }
+    }
+}

@@ -1,0 +1,29 @@
+Imports System.Web.UI
+
+Public Class WebForm1
+    Inherits System.Web.UI.Page
+
+#Region " Web Form Designer Generated Code "
+
+    Protected WithEvents Label1 As System.Web.UI.WebControls.Label
+    Protected WithEvents hlnkSend As System.Web.UI.WebControls.HyperLink
+    Protected WithEvents hlnkMailMessage As System.Web.UI.WebControls.HyperLink
+
+    'This call is required by the Web Form Designer.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+
+    End Sub
+
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Init
+        'CODEGEN: This method call is required by the Web Form Designer
+        'Do not modify it using the code editor.
+        InitializeComponent()
+    End Sub
+
+#End Region
+
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        'Put user code to initialize the page here
+    End Sub
+
+End Class
