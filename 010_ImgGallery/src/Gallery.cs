@@ -14,7 +14,7 @@ namespace ImgGallery
     /// </summary>
     public class Gallery
     {
-        private const String fileSeperator = "\\";                                              //folowwing the date sectioning rule :   <root path>\<folder name>\<date(s)>(" - " separateds)    
+        private static readonly String fileSeperator = Path.DirectorySeparatorChar.ToString();                                              //folowwing the date sectioning rule :   <root path>\<folder name>\<date(s)>(" - " separateds)    
         private String _filePath = String.Empty;                                                //<root path>     
         private String _rootFolderName = String.Empty;                                          //<folder name>
         private String _rootFolderPath = String.Empty;                                          //<root path>\<folder name>
@@ -31,7 +31,7 @@ namespace ImgGallery
         {
             _filePath = filePath;
             _rootFolderName = rootFolderName;
-            _rootFolderPath = filePath + "\\" + rootFolderName;//filePat\rootFolderName
+            _rootFolderPath = filePath + fileSeperator + rootFolderName;//filePat\rootFolderName
             _galleryDefinition = galleryDefinition;
         }
 
