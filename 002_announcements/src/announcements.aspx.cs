@@ -30,6 +30,20 @@ namespace announcements
 
         private void Page_Load(object sender, System.EventArgs e)
         {
+            AnnouncementsEntryRepeater.DataSource = Application["Announcements"];
+            AnnouncementsEntryRepeater.DataBind();
+        }
+
+        private void btnSignAnnouncements_Click(object sender, System.EventArgs e)
+        {
+            if (!Page.IsValid)
+                return;
+            Application.Lock();
+            System.Collections.ArrayList list = (System.Collections.ArrayList)Application["Announcements"] ?? new System.Collections.ArrayList();
+            list.Add(new string[] { txtName.Text, txtMessage.Text });
+            Application["Announcements"] = list;
+            Application.UnLock();
+            Page_Load(sender, e);
         }
 
         /// <summary>
@@ -38,6 +52,7 @@ namespace announcements
         /// </summary>
         private void InitializeComponent()
         {
+            this.btnSignAnnouncements.Click += new System.EventHandler(this.btnSignAnnouncements_Click);
         }
 
         private void Page_Init(object sender, System.EventArgs e)
@@ -65,6 +80,12 @@ namespace announcements
         {
         }
 
+        private void btnClearAnnouncements_Click(object sender, System.EventArgs e)
+        {
+            Application.Remove("Announcements");
+            lblAnnouncementsCleared.Visible = true;
+        }
+
         #region Web Form Designer generated code
         /// <summary>
         ///		Required method for Designer support - do not modify
@@ -72,6 +93,7 @@ namespace announcements
         /// </summary>
         private void InitializeComponent()
         {
+            this.btnClearAnnouncements.Click += new System.EventHandler(this.btnClearAnnouncements_Click);
         }
         #endregion
 

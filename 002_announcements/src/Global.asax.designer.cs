@@ -1,0 +1,9 @@
+namespace announcements
+{
+    public partial class Global
+    {
+        private void InitializeComponent()
+        {
+        }
+    }
+}

@@ -1,0 +1,1 @@
+<%@ Application Inherits="xl_aspx.Global" %>

@@ -1,0 +1,6 @@
+namespace xl_aspx {
+    public partial class Global {
+        private void InitializeComponent() {
+        }
+    }
+}
