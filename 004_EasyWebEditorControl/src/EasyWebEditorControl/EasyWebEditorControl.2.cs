@@ -10,12 +10,6 @@ using System.Drawing.Imaging;
 
 namespace EasyWebEditorControl
 {
-	[
-	ToolboxData("<{0}:EasyWebEdit runat=server></{0}:EasyWebEdit>"),
-	Designer(typeof(EasyWebEditDesigner)),
-	ToolboxBitmap(typeof(System.Drawing.Bitmap)),
-	ValidationProperty("HTMLValue")
-	]
 	public partial class EasyWebEdit : System.Web.UI.WebControls.WebControl, INamingContainer
 	{
 		#region TypeConverters
