@@ -173,7 +173,7 @@ namespace Cpanel
         imgEdit.ImageUrl      = "images/btnEdit.gif";
        
 
-        imgEdit.NavigateUrl   = "EditFile.aspx?ID=" + GetCurDir() + "\\"
+        imgEdit.NavigateUrl   = "~/Admin/EasyWebEditor.aspx?ID=" + GetCurDir() + "/"
                                 + DataBinder.Eval(e.Item.DataItem, "filename");;
         int iType             = int.Parse(DataBinder.Eval(e.Item.DataItem, "type" , "{0}"));
 

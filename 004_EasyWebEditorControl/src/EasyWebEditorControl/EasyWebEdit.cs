@@ -635,5 +635,34 @@ namespace EasyWebEditorControl
 	   }
 	get { return showParagraphBreakButton; }
 	}
+	// Show lists and buttons of the second row
+	[Category("Appearance"), Browsable(true)]
+	public bool ShowStyleList { set { showStyleList = value; styleButtonCell.Visible = value; } get { return showStyleList; } }
+	[Category("Appearance"), Browsable(true)]
+	public bool ShowFontList { set { showFontList = value; fontButtonCell.Visible = value; } get { return showFontList; } }
+	[Category("Appearance"), Browsable(true)]
+	public bool ShowFontsizeList { set { showFontsizeList = value; fontsizeButtonCell.Visible = value; } get { return showFontsizeList; } }
+	[Category("Appearance"), Browsable(true)]
+	public bool ShowSubSuperscriptButtons { set { showSubSuperscriptButtons = value; subscriptButtonCell.Visible = value; superscriptButtonCell.Visible = value; subsuperscriptSeparatorCell.Visible = value; } get { return showSubSuperscriptButtons; } }
+	[Category("Appearance"), Browsable(true)]
+	public bool ShowInsertImageButton { set { showInsertImageButton = value; insertimageButtonCell.Visible = value; } get { return showInsertImageButton; } }
+	[Category("Appearance"), Browsable(true)]
+	public bool ShowInsertTableButton { set { showInsertTableButton = value; inserttableButtonCell.Visible = value; } get { return showInsertTableButton; } }
+	[Category("Appearance"), Browsable(true)]
+	public bool ShowCreateLinkButton { set { showCreateLinkButton = value; createlinkButtonCell.Visible = value; } get { return showCreateLinkButton; } }
+	[Category("Appearance"), Browsable(true)]
+	public bool ShowInsertHRButton { set { showInsertHRButton = value; insertHrButtonCell.Visible = value; } get { return showInsertHRButton; } }
+
+	[Category("Appearance"), TypeConverter(typeof(StyleConverter))]
+	public string DesignStyle { get { return designstyle; } set { designstyle = value; } }
+
+	// The edited HTML: set by the page, else what the browser copied into the hidden field on post-back
+	private string htmlValue;
+	[Browsable(false)]
+	public string HTMLValue { get { return GetHTMLValueSession(); } set { htmlValue = value; EditorDIV.InnerHtml = value; } }
+	private string GetHTMLValueSession()
+	{
+		return htmlValue ?? Page?.Request.Form[ClientID + "XYZ"] ?? "";
+	}
 	}
 }

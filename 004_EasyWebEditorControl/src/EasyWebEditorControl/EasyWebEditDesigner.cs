@@ -91,7 +91,7 @@ namespace EasyWebEditorControl
 
 			if (ew.ShowUndoRedoButtons)
 			{
-				htmlBlock =    htmlBlock + "<td style='background-color:" + backColor + ";border-color:" + backColor +";border-width:1px;border-style:Solid;'><input type='image' src='" + ew.UndoImage + "' border='0' style='border-color:" + backColor +";' /></td>";
+				htmlBlock =    htmlBlock + "<td style='background-color:" + backColor + ";border-color:" + backColor +";border-width:1px;border-style:Solid;'><input type='image' src='" + ew.undoImage + "' border='0' style='border-color:" + backColor +";' /></td>";
 				
 				htmlBlock =    htmlBlock + "<td style='background-color:" + backColor + ";border-color:" + backColor +";border-width:1px;border-style:Solid;'><input type='image' src='" + ew.redoImage + "' border='0' style='border-color:" + backColor +";' /></td>";
 				htmlBlock =    htmlBlock + imageSrc;

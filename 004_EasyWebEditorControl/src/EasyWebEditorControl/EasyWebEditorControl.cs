@@ -1727,13 +1727,13 @@ namespace EasyWebEditorControl
                     {
                         switchTable += "\t\t<SPAN style='cursor:hand'><img src='" + normalTabOff + "' border='0px' alt='' id='" + EditorDIV.ClientID
                         + "normaltab' name='normaltab1' onclick=\"setActiveEditor('" + EditorDIV.ClientID + "');" + ClientID.ToString() + "setMode(false)\"></SPAN>";
-                        switchTable += "<SPAN style='cursor:hand'><img src='" + HtmlTabOn + "' " + borderstyle + " border='0' alt='' id='" + EditorDIV.ClientID
+                        switchTable += "<SPAN style='cursor:hand'><img src='" + htmlTabOn + "' " + borderstyle + " border='0' alt='' id='" + EditorDIV.ClientID
                         + "htmltab' name='htmltab1' onclick=\"setActiveEditor('" + EditorDIV.ClientID + "');" + ClientID.ToString() + "setMode(true)\"></SPAN>";
                     }
                     else
                     {
                         switchTable += "\t\t<SPAN style='cursor:hand'><img src='" + normalTabOff + "' border='0px' alt=''></SPAN>";
-                        switchTable += "<SPAN style='cursor:hand'><img src='" + HtmlTabOn + "' " + borderstyle + " border='0px' alt=''></SPAN>";
+                        switchTable += "<SPAN style='cursor:hand'><img src='" + htmlTabOn + "' " + borderstyle + " border='0px' alt=''></SPAN>";
                     }
 
                 }
