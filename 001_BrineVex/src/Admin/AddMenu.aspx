@@ -1,0 +1,7 @@
+<%@ Page Language="C#" AutoEventWireup="false" Inherits="BrineVex.Admin.AddMenu" %>
+<html><head><title>Add menu item</title><script src="Admin.js"></script></head><body><form runat="server">
+Title <asp:TextBox id="txtTitle" runat="server" /><br>
+URL <asp:TextBox id="txtURL" runat="server" /> or file <asp:ListBox id="listFile" Rows="5" runat="server" /><br>
+Sequence <asp:TextBox id="txtSequence" runat="server" /><br>
+<asp:Button id="btnModify" Text="Add" runat="server" /> <asp:Button id="btnCancel" Text="Cancel" runat="server" />
+</form></body></html>
