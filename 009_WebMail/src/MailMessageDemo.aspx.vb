@@ -95,6 +95,6 @@ Public Class MailMessageDemo
         Next
         mm.BodyFormat = CType(CInt(ddlFormat.SelectedItem.Value), MailFormat)
         mm.Priority = CType(CInt(ddlPriority.SelectedItem.Value), MailPriority)
-        SmtpMail.Send(mm)
+        MailServer.Send(mm)
     End Sub
 End Class

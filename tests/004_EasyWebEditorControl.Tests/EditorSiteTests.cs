@@ -10,7 +10,7 @@ using Xunit;
 
 public class SiteFixture : IDisposable
 {
-	public const string Url = "http://localhost:8104/Default.aspx";
+	public const string Url = "http://127.0.0.1:8104/Default.aspx";
 	Process xsp;
 
 	public SiteFixture()
@@ -18,8 +18,12 @@ public class SiteFixture : IDisposable
 		string site = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../site"));
 		Directory.CreateDirectory(Path.Combine(site, "bin"));
 		File.Copy(typeof(EasyWebEditorControl.EasyWebEdit).Assembly.Location, Path.Combine(site, "bin/EasyWebEditorControl.dll"), true);
-		xsp = Process.Start(new ProcessStartInfo("xsp4", "--port 8104 --root \"" + site + "\" --nonstop") { UseShellExecute = false, RedirectStandardOutput = true });
-		for (int i = 0; i < 60; i++)
+		// xsp4 does not start under this Mono (see SiteHost.cs); SiteHost serves the site the same way
+		string dir = AppDomain.CurrentDomain.BaseDirectory;
+		var psi = new ProcessStartInfo("mono", "\"" + Path.Combine(dir, "SiteHost.exe") + "\" 8104 \"" + site + "\"") { UseShellExecute = false };
+		psi.EnvironmentVariables["MONO_PATH"] = dir;
+		xsp = Process.Start(psi);
+		for (int i = 0; i < 30; i++)
 		{
 			try { new WebClient().DownloadString(Url); return; } catch (WebException) { Thread.Sleep(1000); }
 		}

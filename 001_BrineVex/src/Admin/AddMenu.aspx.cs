@@ -33,7 +33,7 @@ namespace BrineVex.Admin
 				FileInfo [] arrFileInfo = dir.GetFiles();
 				foreach (FileInfo item in arrFileInfo)
 				{
-					listFile.Items.Add(item.ToString());
+					listFile.Items.Add(item.Name);
 				}
 
 				listFile.SelectedIndex = 0;

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" AutoEventWireup="false" Inherits="BrineVex.Admin.EditFile" %>
+<%@ Page Language="C#" AutoEventWireup="false" ValidateRequest="false" Inherits="BrineVex.Admin.EditFile" %>
 <%@ Register TagPrefix="ewe" Namespace="EasyWebEditorControl" Assembly="EasyWebEditorControl" %>
 <html><head><title>Edit file</title><script src="Admin.js"></script></head><body><form runat="server">
 <ewe:EasyWebEdit id="EasyWebEdit1" runat="server" /><br>

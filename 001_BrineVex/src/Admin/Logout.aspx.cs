@@ -20,7 +20,7 @@ namespace BrineVex.Admin
 			Response.Write("function onLoad1()");
 			Response.Write("{\n");
 			Response.Write("alert('Времето на сесията изтече. Моля използвайте отново страницата за ВХОД')\n");
-			Response.Write("setTimeout(\"parent.location='logon.aspx'\",1000)\n");
+			Response.Write("setTimeout(\"parent.location='Logon.aspx'\",1000)\n");
 			Response.Write("}\n");
 			Response.Write("</SCRIPT>\n</HEAD><BODY onLoad=\"JavaScript:onLoad1();\"></BODY></HTML>\n");
 			Response.Flush();
