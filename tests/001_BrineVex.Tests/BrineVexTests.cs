@@ -5,7 +5,6 @@ using System.Linq;
 using System.Net;
 using System.Text;
 using System.Text.RegularExpressions;
-using System.Web;
 using Xunit;
 
 // Serves a copy of the site (so its database and files may change) and talks to it as a browser would.
@@ -42,10 +41,10 @@ public class BrineVexSite : IDisposable
     public string Post(string page, string html, params string[] fields)
     {
         var all = Regex.Matches(html, "name=\"(__\\w+)\" id=\"\\w+\" value=\"([^\"]*)\"").Cast<Match>()
-            .SelectMany(m => new[] { m.Groups[1].Value, HttpUtility.HtmlDecode(m.Groups[2].Value) }).Concat(fields).ToArray();
+            .Where(m => !fields.Contains(m.Groups[1].Value)).SelectMany(m => new[] { m.Groups[1].Value, WebUtility.HtmlDecode(m.Groups[2].Value) }).Concat(fields).ToArray();
         var body = new StringBuilder();
         for (int i = 0; i < all.Length; i += 2)
-            body.Append("--b\r\nContent-Disposition: form-data; name=\"" + all[i] + "\"" + (all[i].Contains("$file") ? "; filename=\"" + all[i + 1] + "\"\r\n\r\ndata" : "\r\n\r\n" + all[i + 1]) + "\r\n");
+            body.Append("--b\r\nContent-Disposition: form-data; name=\"" + all[i] + "\"" + (all[i].Contains("$file") ? "; filename=\"" + all[i + 1] + "\"\r\nContent-Type: text/plain\r\n\r\ndata" : "\r\n\r\n" + all[i + 1]) + "\r\n");
         return Send(page, "multipart/form-data; boundary=b", body + "--b--\r\n");
     }
 
@@ -145,13 +144,14 @@ public class BrineVexTests : IClassFixture<BrineVexSite>
         Assert.True(Directory.Exists(Path.Combine(site.Dir, "HTMLFiles", "Sub")));
         page = site.Post("WebFileManager.aspx", page, "__EVENTTARGET", "FileManager1$dgFile$ctl01$lnkName", "__EVENTARGUMENT", "");
         page = site.Post("WebFileManager.aspx", page, "FileManager1$file1", "a.txt", "FileManager1$file3", "b.txt", "FileManager1$btnUpload", "Upload");
-        Assert.True(File.Exists(Path.Combine(site.Dir, "HTMLFiles", "Sub", "b.txt")));
         Assert.Contains("2 object(s)", page);
+        string first = Regex.Match(page, "ctl01\\$lnkName&#39;,&#39;&#39;\\)\">([ab]).txt<").Groups[1].Value;
         page = site.Post("WebFileManager.aspx", page, "__EVENTTARGET", "FileManager1$dgFile$ctl01$ctl00", "__EVENTARGUMENT", "");
-        page = site.Post("WebFileManager.aspx", page, "FileManager1$dgFile$ctl01$txtEditName", "c.txt", "__EVENTTARGET", "FileManager1$dgFile$ctl01$ctl00", "__EVENTARGUMENT", "");
-        Assert.True(File.Exists(Path.Combine(site.Dir, "HTMLFiles", "Sub", "c.txt")));
+        page = site.Post("WebFileManager.aspx", page, "FileManager1$dgFile$ctl01$txtEditName", "c.txt", "__EVENTTARGET", "FileManager1$dgFile$ctl01$ctl02", "__EVENTARGUMENT", "");
+        Assert.Equal(new[] { "c.txt", first == "a" ? "b.txt" : "a.txt" }, Directory.GetFiles(Path.Combine(site.Dir, "HTMLFiles", "Sub")).Select(Path.GetFileName).OrderByDescending(n => n));
         page = site.Post("WebFileManager.aspx", page, "__EVENTTARGET", "FileManager1$dgFile$ctl00$ctl00", "__EVENTARGUMENT", "");
-        Assert.Matches("c.txt[\\s\\S]*b.txt", page);
+        page = site.Post("WebFileManager.aspx", page, "__EVENTTARGET", "FileManager1$dgFile$ctl00$ctl00", "__EVENTARGUMENT", "");
+        Assert.Matches("c.txt[\\s\\S]*[ab].txt", page);
         page = site.Post("WebFileManager.aspx", page, "FileManager1$dgFile$ctl01$chkChecked", "on", "FileManager1$btnDelete.x", "1", "FileManager1$btnDelete.y", "1");
         Assert.Contains("1 object(s)", page);
         page = site.Post("WebFileManager.aspx", page, "FileManager1$btnGoUp.x", "1", "FileManager1$btnGoUp.y", "1");

@@ -49,7 +49,7 @@ public class EditorSiteTests : IClassFixture<SiteFixture>
 		Assert.Contains("function cmdExec(cmd,opt)", page);
 		Assert.Contains("name=\"E1XYZ\"", page);
 		// file picker: the Insert Image button opens the image dialog with its source field
-		Assert.Contains("cmdExec('InsertImage')", page);
+		Assert.Contains("cmdExec('InsertImage')", WebUtility.HtmlDecode(page));
 		Assert.Contains("case \"InsertImage\":\n\t\tShowDialog('ImageDialog');", page);
 		Assert.Matches("<DIV ID='E1_EDITORImageDialog'[^>]*>.*<input type='text' id='E1_imgsrc'/>", page);
 

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" %>
+<%@ Page Language="C#" ValidateRequest="false" %>
 <%@ Register TagPrefix="ewe" Namespace="EasyWebEditorControl" Assembly="EasyWebEditorControl" %>
 <script runat="server">
 void Page_Load(object s, EventArgs e) { if (!IsPostBack) E1.HTMLValue = "<b>hello</b>"; else Out.Text = "[" + Server.HtmlEncode(E1.HTMLValue) + "]"; }
