@@ -10,7 +10,7 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
 fi
 export MAILDIR="${MAILDIR:-$(mktemp -d)}"
-/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$MAILDIR" >/dev/null 2>&1 & pids+=($!)
+/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox "$MAILDIR" >/dev/null 2>&1 & pids+=($!)
 sleep 2
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 out=$(mktemp)

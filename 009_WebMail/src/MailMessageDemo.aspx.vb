@@ -95,6 +95,6 @@ Public Class MailMessageDemo
         Next
         mm.BodyFormat = CType(CInt(ddlFormat.SelectedItem.Value), MailFormat)
         mm.Priority = CType(CInt(ddlPriority.SelectedItem.Value), MailPriority)
-        MailServer.Send(mm)
+        SmtpMail.Send(mm)
     End Sub
 End Class

@@ -42,6 +42,6 @@ Public Class SmtpMailSend
   End Sub
 
   Private Sub btnSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSend.Click
-      MailServer.Send(New MailMessage With {.From = txtFrom.Text, .To = txtTo.Text, .Subject = txtSubject.Text, .Body = txtBody.Text})
+      SmtpMail.Send(txtFrom.Text, txtTo.Text, txtSubject.Text, txtBody.Text)
   End Sub
 End Class

@@ -109,7 +109,9 @@ public class BrineVexTests : IClassFixture<BrineVexSite>
 
         string id = Regex.Match(site.Get("ListMenus.aspx"), "href=\"EditMenu.aspx\\?ID=(\\d+)\">Home<").Groups[1].Value;
         string edit = site.Get("EditMenu.aspx?ID=" + id);
-        Assert.Contains("value=\"HTMLFiles/Sample.html\" name=\"txtFileName\"", edit);
+        Assert.Contains("value=\"Sample.html\" name=\"txtFileName\"", edit);
+        site.Post("EditMenu.aspx?ID=" + id, edit, "txtTitle", "Start", "txtURL", "", "txtFileName", "Sample.html", "txtSequence", "1", "btnModify", "Save");
+        Assert.Contains("<td>HTMLFiles/Sample.html</td>", site.Get("ListMenus.aspx"));
         site.Post("EditMenu.aspx?ID=" + id, edit, "txtTitle", "News", "txtURL", "http://localhost/news", "txtFileName", "", "txtSequence", "2", "btnModify", "Save");
 
         string list = site.Get("ListMenus.aspx");
@@ -126,6 +128,8 @@ public class BrineVexTests : IClassFixture<BrineVexSite>
         string url = "EasyWebEditor.aspx?ID=HTMLFiles/Sample.html";
         string page = site.Get(url);
         Assert.Contains("Sample page.", page);
+        Assert.Contains("/images/1Bold.gif", page);
+        site.Get("../images/1Bold.gif");
         site.Post(url, page, "EasyWebEdit1XYZ", "<p>Saved</p>", "btnSave", "Save");
         Assert.Contains("<p>Saved</p>", File.ReadAllText(Path.Combine(site.Dir, "HTMLFiles", "Sample.html")));
         site.Post(url, page, "btnCancel", "Cancel");
@@ -145,6 +149,7 @@ public class BrineVexTests : IClassFixture<BrineVexSite>
         page = site.Post("WebFileManager.aspx", page, "__EVENTTARGET", "FileManager1$dgFile$ctl01$lnkName", "__EVENTARGUMENT", "");
         page = site.Post("WebFileManager.aspx", page, "FileManager1$file1", "a.txt", "FileManager1$file3", "b.txt", "FileManager1$btnUpload", "Upload");
         Assert.Contains("2 object(s)", page);
+        Assert.Equal("data", site.Post("WebFileManager.aspx", page, "__EVENTTARGET", "FileManager1$dgFile$ctl01$lnkName", "__EVENTARGUMENT", ""));
         string first = Regex.Match(page, "ctl01\\$lnkName&#39;,&#39;&#39;\\)\">([ab]).txt<").Groups[1].Value;
         page = site.Post("WebFileManager.aspx", page, "__EVENTTARGET", "FileManager1$dgFile$ctl01$ctl00", "__EVENTARGUMENT", "");
         page = site.Post("WebFileManager.aspx", page, "FileManager1$dgFile$ctl01$txtEditName", "c.txt", "__EVENTTARGET", "FileManager1$dgFile$ctl01$ctl02", "__EVENTARGUMENT", "");

@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Net.Sockets
 Imports Xunit
 
-' Serves the site on 8109 and uses the SMTP server of tests/run.sh (127.0.0.1:2525, $MAILDIR) or starts one like it.
+' Serves the site on 8109 and uses the SMTP server of tests/run.sh (127.0.0.1:25, $MAILDIR) or starts one like it.
 Public Class WebMailSite
     Implements IDisposable
     Public ReadOnly Site As New Site(8109, "009_WebMail/src", "WebForm1.aspx")
@@ -12,11 +12,11 @@ Public Class WebMailSite
 
     Public Sub New()
         Try
-            Using c As New TcpClient("127.0.0.1", 2525)
+            Using c As New TcpClient("127.0.0.1", 25)
             End Using
         Catch ex As SocketException
             MailDir = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-            smtp = Process.Start("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox " & MailDir)
+            smtp = Process.Start("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox " & MailDir)
             Threading.Thread.Sleep(2000)
         End Try
         For Each d In {"tmp", "new", "cur"}
@@ -83,5 +83,6 @@ Public Class WebMailTests
         Assert.Contains("Importance: high", mail)
         Assert.Contains("text/html", mail)
         Assert.Contains("filename=""" & Path.GetFileName(file) & """", mail)
+        Assert.DoesNotContain("smtpserverport", mail)
     End Sub
 End Class

@@ -52,7 +52,7 @@ namespace BrineVex.Admin
 				
 				else
 
-					txtFileName.Text =dr["URL"].ToString() ;
+					txtFileName.Text = System.Text.RegularExpressions.Regex.Replace(dr["URL"].ToString(), "^HTMLFiles/", "");
 				txtSequence.Text = dr["DisplaySequence"].ToString();
 
 				txtTitle.Text = dr["Title"].ToString();

@@ -234,7 +234,7 @@ namespace Cpanel
         {
           string path     = Path.Combine(GetCurDir(),lnk.Text);
                     Response.AddHeader("Content-Disposition", "attachment; filename=" + lnk.Text.Trim());
-                    Response.WriteFile(path);
+                    Response.WriteFile(Path.GetFullPath(path));
           Response.End();
         }
         
