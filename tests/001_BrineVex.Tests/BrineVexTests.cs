@@ -84,16 +84,27 @@ public class BrineVexTests : IClassFixture<BrineVexSite>
         Assert.Contains(Expired, site.Get("Default.aspx"));
         site.Logon("admin");
         Assert.EndsWith("/Admin/Default.aspx", site.Location);
-        Assert.DoesNotContain(Expired, site.Get("Default.aspx"));
+        Assert.EndsWith(AdminLink, site.Get("Default.aspx").TrimEnd());
     }
 
     [Theory]
     [InlineData("Default.aspx")] [InlineData("AdminMenu.aspx")] [InlineData("ListMenus.aspx")] [InlineData("AddMenu.aspx")] [InlineData("EditMenu.aspx")]
+    [InlineData("EasyWebEditor.aspx?ID=HTMLFiles/Sample.html")] [InlineData("WebFileManager.aspx")]
     public void Job2_PrivatePagesNeedSession(string page)
     {
         string html = site.Get(page);
         Assert.Contains(Expired, html);
-        Assert.EndsWith(AdminLink, html.TrimEnd());
+        Assert.EndsWith("</BODY></HTML>", html.TrimEnd());
+    }
+
+    [Fact]
+    public void Job2_PostsWithoutSessionChangeNothing()
+    {
+        site.Post("AddMenu.aspx", "", "__EVENTTARGET", "", "txtTitle", "Ghost", "txtURL", "http://localhost/ghost", "txtSequence", "9", "btnModify", "Add");
+        site.Post("EasyWebEditor.aspx?ID=HTMLFiles/Sample.html", "", "__EVENTTARGET", "", "EasyWebEdit1XYZ", "<p>Ghost</p>", "btnSave", "Save");
+        Assert.DoesNotContain("Ghost", File.ReadAllText(Path.Combine(site.Dir, "HTMLFiles", "Sample.html")));
+        site.Logon("admin");
+        Assert.DoesNotContain("Ghost", site.Get("ListMenus.aspx"));
     }
 
     [Fact]
@@ -125,6 +136,7 @@ public class BrineVexTests : IClassFixture<BrineVexSite>
     [Fact]
     public void Job6_EditorOpensSavesAndRefusesOutsidePaths()
     {
+        site.Logon("admin");
         string url = "EasyWebEditor.aspx?ID=HTMLFiles/Sample.html";
         string page = site.Get(url);
         Assert.Contains("Sample page.", page);
@@ -142,6 +154,7 @@ public class BrineVexTests : IClassFixture<BrineVexSite>
     [Fact]
     public void Job7_FileManager()
     {
+        site.Logon("admin");
         string page = site.Get("WebFileManager.aspx");
         Assert.Contains("EasyWebEditor.aspx?ID=HTMLFiles/Sample.html", page);
         page = site.Post("WebFileManager.aspx", page, "FileManager1$txtNewDirectory", "Sub", "FileManager1$Imagebutton1.x", "1", "FileManager1$Imagebutton1.y", "1");

@@ -80,8 +80,14 @@ namespace BrineVex.Admin
 			cmd.Parameters.AddWithValue("?", txtTitle.Text.Trim());
 			cmd.Parameters.AddWithValue("?", url.Trim());
 			cmd.Parameters.AddWithValue("?", txtSequence.Text.Trim());
-			cmd.ExecuteNonQuery();
-			conn.Close();
+			try
+			{
+				cmd.ExecuteNonQuery();
+			}
+			finally
+			{
+				conn.Close();
+			}
 			Response.Redirect("ListMenus.aspx");
 			
 			

@@ -15,7 +15,7 @@ namespace BrineVex.Admin
 	/// <summary>
 	/// Summary description for EditFile.
 	/// </summary>
-	public class EditFile : System.Web.UI.Page
+	public class EditFile : BaseFormPrivate
 	{
 		protected EasyWebEditorControl.EasyWebEdit EasyWebEdit1;
 		protected Button btnSave;

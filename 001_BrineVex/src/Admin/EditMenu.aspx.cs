@@ -104,8 +104,14 @@ namespace BrineVex.Admin
 			cmd.Parameters.AddWithValue("?", strURL.Trim());
 			cmd.Parameters.AddWithValue("?", txtSequence.Text.Trim());
 			cmd.Parameters.AddWithValue("?", Request.QueryString["ID"].Trim());
-			cmd.ExecuteNonQuery();
-			conn.Close();
+			try
+			{
+				cmd.ExecuteNonQuery();
+			}
+			finally
+			{
+				conn.Close();
+			}
 			Response.Redirect("ListMenus.aspx");
 		}
 

@@ -58,6 +58,7 @@ namespace BrineVex.Admin
 			cmd.Parameters.AddWithValue("?", txtLogin.Text.Trim());
 			cmd.Parameters.AddWithValue("?", txtPassword.Text.Trim());
 			int currentCount=Convert.ToInt16(cmd.ExecuteScalar().ToString());
+			ObjConn.Close();
 			if (currentCount > 0)
 			{
 				Session["ClientID"] = txtLogin.Text.Trim();

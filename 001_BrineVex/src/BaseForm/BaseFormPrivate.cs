@@ -18,7 +18,7 @@ namespace BrineVex.BaseForm
 		}
 		
 		
-		protected override void Render(System.Web.UI.HtmlTextWriter writer) 
+		protected override void OnInit(System.EventArgs e)
 		{
 
 			if (Session["ClientID"] == null)
@@ -32,8 +32,9 @@ namespace BrineVex.BaseForm
 				Response.Write("}\n");
 				Response.Write("</SCRIPT>\n</HEAD><BODY onLoad=\"JavaScript:onLoad1();\"></BODY></HTML>\n");
 				Response.Flush();
+				Response.End();
 			}
-			base.Render(writer);
+			base.OnInit(e);
 		}
 	}
 }

@@ -79,7 +79,7 @@ namespace Cpanel
       {
         dr = dt.NewRow();
 		dr["filename"] = fileInfo.Name;
-		dr["size"] = (int)fileInfo.Length/1024;
+		dr["size"] = (int)(fileInfo.Length/1024);
 		dr["type"] = "1";
 		dr["modified"] = DateTime.Parse((fileInfo.LastWriteTime).ToString()).ToString("MM/dd/yyyy h:mm tt");
         dt.Rows.Add(dr);
