@@ -9,7 +9,7 @@
   <p><asp:Label id="Label7" runat="server" Text="Bcc:" /> <asp:TextBox id="txtBCC" runat="server" /></p>
   <p><asp:Label id="Label4" runat="server" Text="Subject:" /> <asp:TextBox id="txtSubject" runat="server" /></p>
   <p><asp:Label id="Label5" runat="server" Text="Body:" /><br /><asp:TextBox id="txtBody" runat="server" TextMode="MultiLine" Rows="6" Columns="50" /></p>
-  <p><asp:Label id="Label9" runat="server" Text="Attachments (file paths on the server):" /><br />
+  <p><asp:Label id="Label9" runat="server" Text="Attachments (files of the site's Attachments folder):" /><br />
   <asp:ListBox id="lstAttachments" runat="server" Rows="4" /><br />
   <asp:TextBox id="txtAttachment" runat="server" /> <asp:Button id="btnAdd" runat="server" Text="Add" /> <asp:Button id="btnRemove" runat="server" Text="Remove" /></p>
   <p><asp:Label id="Label10" runat="server" Text="Format:" /> <asp:DropDownList id="ddlFormat" runat="server" />

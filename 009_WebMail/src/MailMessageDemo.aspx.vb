@@ -91,7 +91,7 @@ Public Class MailMessageDemo
         mm.Body = txtBody.Text
 
         For Each li In lstAttachments.Items
-            mm.Attachments.Add(New MailAttachment(li.Text))
+            mm.Attachments.Add(New MailAttachment(System.IO.Path.Combine(Server.MapPath("Attachments"), System.IO.Path.GetFileName(li.Text))))
         Next
         mm.BodyFormat = CType(CInt(ddlFormat.SelectedItem.Value), MailFormat)
         mm.Priority = CType(CInt(ddlPriority.SelectedItem.Value), MailPriority)

@@ -73,7 +73,7 @@ Public Class WebMailTests
         Assert.Contains("<option value=""1"">Html", page)
         Assert.Contains("<option value=""2"">High", page)
         page = f.Site.Post("MailMessageDemo.aspx", page, "txtAttachment", "/nothing/here", "btnAdd", "Add", "ddlFormat", "0", "ddlPriority", "0")
-        page = f.Site.Post("MailMessageDemo.aspx", page, "txtAttachment", file, "btnAdd", "Add", "ddlFormat", "0", "ddlPriority", "0")
+        page = f.Site.Post("MailMessageDemo.aspx", page, "txtAttachment", "Sample.txt", "btnAdd", "Add", "ddlFormat", "0", "ddlPriority", "0")
         page = f.Site.Post("MailMessageDemo.aspx", page, "lstAttachments", "/nothing/here", "btnRemove", "Remove", "ddlFormat", "0", "ddlPriority", "0")
         Assert.DoesNotContain("/nothing/here", page)
         f.Site.Post("MailMessageDemo.aspx", page, "txtFrom", "a@example.org", "txtTo", "b@example.org", "txtCC", "c@example.org", "txtBCC", "d@example.org",
@@ -82,7 +82,14 @@ Public Class WebMailTests
         Assert.Contains("Cc: <c@example.org>", mail)
         Assert.Contains("Importance: high", mail)
         Assert.Contains("text/html", mail)
-        Assert.Contains("filename=""" & Path.GetFileName(file) & """", mail)
+        Assert.Contains("filename=""Sample.txt""", mail)
         Assert.DoesNotContain("smtpserverport", mail)
+
+        page = f.Site.Post("MailMessageDemo.aspx", f.Site.Get("MailMessageDemo.aspx"), "txtAttachment", file, "btnAdd", "Add", "ddlFormat", "0", "ddlPriority", "0")
+        Try
+            f.Site.Post("MailMessageDemo.aspx", page, "txtFrom", "a@example.org", "txtTo", "b@example.org", "txtSubject", stamp & "outside", "ddlFormat", "0", "ddlPriority", "0", "btnSend", "Send")
+        Catch ex As Net.WebException
+        End Try
+        Assert.Null(f.MailWithSubject(stamp & "outside"))
     End Sub
 End Class
