@@ -52,6 +52,9 @@ public class EditorSiteTests : IClassFixture<SiteFixture>
 		Assert.Contains("cmdExec('InsertImage')", WebUtility.HtmlDecode(page));
 		Assert.Contains("case \"InsertImage\":\n\t\tShowDialog('ImageDialog');", page);
 		Assert.Matches("<DIV ID='E1_EDITORImageDialog'[^>]*>.*<input type='text' id='E1_imgsrc'/>", page);
+		// each swatch of the color menu has one style attribute, holding its background color
+		Assert.Matches("<td style='[^']*background-color:#FF0000[^']*' onMouseOver='parent.showColor", page);
+		Assert.DoesNotMatch("<td style='[^']*'[^>]* style=", page);
 
 		// the browser's copyHTML() puts the edited HTML into E1XYZ before the post
 		var form = new NameValueCollection {

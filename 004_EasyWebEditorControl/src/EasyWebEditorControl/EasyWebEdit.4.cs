@@ -436,7 +436,7 @@ namespace EasyWebEditorControl
                 sClientScriptBlock += "if(imgbordersize!='' && imgbordersize!=undefined){imageTag += ' border=' + imgbordersize};\n";
                 sClientScriptBlock += "if(imgalignment!='' && imgalignment!=undefined){imageTag += ' align=' + imgalignment};\n";
                 sClientScriptBlock += "if(imagewidth!='' && imagewidth!=undefined){imageTag += ' width=' + imagewidth};\n";
-                sClientScriptBlock += "if(imageheigth!='' && imageheigth!=undefined){imageTag += ' heigth=' + imageheigth};\n";
+                sClientScriptBlock += "if(imageheigth!='' && imageheigth!=undefined){imageTag += ' height=' + imageheigth};\n";
                 sClientScriptBlock += "if(imagehorspace!='' && imagehorspace!=undefined){imageTag += ' hspace=' + imagehorspace};\n";
                 sClientScriptBlock += "if(imagevertspace!='' && imagevertspace!=undefined){imageTag += ' vspace=' + imagevertspace};\n";
                 sClientScriptBlock += "imageTag += '>';\n";
@@ -579,9 +579,9 @@ namespace EasyWebEditorControl
                 sClientScriptBlock += "function modifyColSpan(action) {\n";
                 sClientScriptBlock += "\tselectedcol = GetSelectedColumn();\n";
                 sClientScriptBlock += "\tvar selectedrow = GetSelectedRecord();\n";
+                sClientScriptBlock += "\tif (selectedcol != null) {\n";
                 sClientScriptBlock += "\tvar index = selectedcol.cellIndex+1;\n";
                 sClientScriptBlock += "\tvar numberofcells = selectedrow.cells.length;\n";
-                sClientScriptBlock += "\tif (selectedcol != null) {\n";
                 sClientScriptBlock += "\t\tif (action == 'increaseby1') {\n";
                 sClientScriptBlock += "\t\t\tif (index != numberofcells) {\n";
                 sClientScriptBlock += "\t\t\t\tvar colspanofnextcol = selectedrow.cells[index].colSpan;\n";
@@ -668,7 +668,7 @@ namespace EasyWebEditorControl
 
             if (isHTMLMode)
             {
-                sClientScriptBlock += "var "+ this.ClientID.ToString() + "isHTMLMode = true;\n";
+                sClientScriptBlock += "var "+ this.ClientID.ToString() + "isHTMLMode = true; isHTMLMode = true;\n";
             }
             else
             {
@@ -679,7 +679,7 @@ namespace EasyWebEditorControl
             sClientScriptBlock += "{\n";
             sClientScriptBlock += "\tvar sHTMLContent;\n";
             sClientScriptBlock += "  \tif ("+ this.ClientID.ToString() + "isHTMLMode != bHTMLMode) {;\n";
-            sClientScriptBlock += "  \t\t"+ this.ClientID.ToString() + "isHTMLMode = bHTMLMode;\n";
+            sClientScriptBlock += "  \t\tisHTMLMode = "+ this.ClientID.ToString() + "isHTMLMode = bHTMLMode;\n";
             sClientScriptBlock += "\t\tvar elActiveEditor = document.getElementById(actEditor);\n";
             sClientScriptBlock += "  \t\tif ("+ this.ClientID.ToString() + "isHTMLMode){ \n";
             sClientScriptBlock += "  \t\t\tsHTMLContent=elActiveEditor.innerHTML;elActiveEditor.innerText=sHTMLContent; document.getElementById(actEditor+'htmltab').src = '" + htmlTabOn + "'; document.getElementById(actEditor+'normaltab').src = '" + normalTabOff + "'; document.getElementById(actEditor+'htmltab').style.borderColor = 'rgb(0,32,128)';document.getElementById(actEditor+'htmltab').border = '" + TabBorderWidth + "px'; document.getElementById(actEditor+'normaltab').border = '0px'; \n";
@@ -870,7 +870,7 @@ namespace EasyWebEditorControl
             sCleanupScript.Append ("function doCleanCode(code) {\n");
 		    sCleanupScript.Append ("\tcode = code.replace(/<([\\w]+) class=([^ |>]*)([^>]*)/gi, \"<$1$3\")    ;\n");
 		    sCleanupScript.Append ("\tcode = code.replace(/<([\\w]+) style=\"([^\"]*)\"([^>]*)/gi, \"<$1$3\")      ;\n");
-		    sCleanupScript.Append ("\tcode = code.replace(/<\\\\?\\??xml[^>]>/gi, \"\")     ;\n");
+		    sCleanupScript.Append ("\tcode = code.replace(/<\\\\?\\??xml[^>]*>/gi, \"\")     ;\n");
 		    sCleanupScript.Append ("\tcode = code.replace(/<\\/?\\w+:[^>]*>/gi, \"\")     ;\n");
 		    sCleanupScript.Append ("\tcode = code.replace(/<p([^>])*>(&nbsp;)*\\s*<\\/p>/gi,\"\")       ;\n");
 		    sCleanupScript.Append ("\tcode = code.replace(/<span([^>])*>(&nbsp;)*\\s*<\\/span>/gi,\"\")  ;\n");
