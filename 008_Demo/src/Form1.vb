@@ -217,6 +217,8 @@ Public Class Form1
 
         If options2Form.Delete = True Then
             objGsmIn.DeleteAfterReceive = 1
+        Else
+            objGsmIn.DeleteAfterReceive = 0
         End If
 
         objGsmIn.Receive()

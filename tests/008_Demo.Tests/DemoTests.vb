@@ -64,6 +64,13 @@ Public Class DemoTests
         Dim list As ListView = Member(f, "listView")
         Assert.Equal({"111 first", "222 second"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text))
         Assert.Empty(Directory.GetFiles(Path.Combine(dev, "in")))
+
+        ' Delete turned off again on the same form keeps the messages on the device
+        File.WriteAllText(Path.Combine(dev, "in", "3.txt"), "From: 333" & vbLf & vbLf & "third")
+        Member(Member(f, "options2Form"), "checkDelete").Checked = False
+        Run(f, "buttonReceive_Click")
+        Assert.Equal("333", list.Items(0).Text)
+        Assert.Single(Directory.GetFiles(Path.Combine(dev, "in")))
     End Sub
 
     <Fact>
