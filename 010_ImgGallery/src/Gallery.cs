@@ -209,7 +209,7 @@ namespace ImgGallery
 
             //Create a new blank image 
             System.Drawing.Image newImg;
-            newImg = new Bitmap(szThumb.Width, szThumb.Height, photoImg.PixelFormat);
+            newImg = new Bitmap(szThumb.Width, szThumb.Height);
 
             // Copies the specified portion of the image at the specified location. 
             Graphics grNewImage = System.Drawing.Graphics.FromImage(newImg);

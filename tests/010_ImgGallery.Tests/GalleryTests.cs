@@ -17,6 +17,8 @@ public class GalleryTests : IDisposable
         Directory.CreateDirectory(Path.Combine(dir, "pics", "g2"));
         using (var wide = new Bitmap(200, 100)) wide.Save(Path.Combine(dir, "pics", "g1", "wide.jpg"), ImageFormat.Jpeg);
         using (var tall = new Bitmap(50, 100)) tall.Save(Path.Combine(dir, "pics", "g1", "tall.jpg"), ImageFormat.Jpeg);
+        // a grayscale JPEG loads with an indexed pixel format
+        File.Copy(Path.Combine(Path.GetDirectoryName(typeof(GalleryTests).Assembly.Location), "gray.jpg"), Path.Combine(dir, "pics", "g1", "gray.jpg"));
         xml = Path.Combine(dir, "galleries.xml");
         File.WriteAllText(xml, "<galleries><gallery><folder>g1</folder></gallery></galleries>");
     }
@@ -33,12 +35,14 @@ public class GalleryTests : IDisposable
         Assert.Single(unused.Rows);
 
         var thumbs = gallery.getThumbs("g1");
-        Assert.Equal(2, thumbs.Count);
+        Assert.Equal(3, thumbs.Count);
         Assert.Contains(thumbs.ToArray(), p => ((Photo)p).PhotoThumb == @"pics\g1\prev\wide.jpg");
         using (var wide = Image.FromFile(Path.Combine(dir, "pics", "g1", "prev", "wide.jpg")))
             Assert.Equal(new Size(92, 46), wide.Size);
         using (var tall = Image.FromFile(Path.Combine(dir, "pics", "g1", "prev", "tall.jpg")))
             Assert.Equal(new Size(46, 92), tall.Size);
+        using (var gray = Image.FromFile(Path.Combine(dir, "pics", "g1", "prev", "gray.jpg")))
+            Assert.Equal(new Size(92, 61), gray.Size);
 
         galleries.Tables[0].Rows.Add("g2");
         gallery.saveGallery(galleries);
