@@ -79,8 +79,8 @@ namespace SmppReceiver
         }
 
         /// <summary>
-        /// The timer is set up enabled with a 1000 ms interval. The list view and the Disconnect
-        /// button start disabled, and a successful connect turns them on.
+        /// The timer is set up disabled with a 1000 ms interval. The timer, the list view and the
+        /// Disconnect button start disabled, and a successful connect turns them on.
         /// </summary>
         private void InitializeComponent()
         {
@@ -277,7 +277,7 @@ namespace SmppReceiver
             this.textLogFile.Size = new System.Drawing.Size(0x1a8, 20);
             this.textLogFile.TabIndex = 0x13;
             this.textLogFile.Text = "";
-            this.Timer1.Enabled = true;
+            this.Timer1.Enabled = false;
             this.Timer1.Interval = 0x3e8;
             this.Timer1.Tick += new System.EventHandler(this.Timer1_Tick);
             this.AutoScaleBaseSize = new System.Drawing.Size(5, 13);
@@ -397,6 +397,7 @@ namespace SmppReceiver
             Application.UserAppDataRegistry.SetValue("SystemID", this.textSystemID.Text);
             Application.UserAppDataRegistry.SetValue("Password", this.textPassword.Text);
             Application.UserAppDataRegistry.SetValue("SystemType", this.textSystemType.Text);
+            Application.UserAppDataRegistry.SetValue("Logfile", this.textLogFile.Text);
             Application.UserAppDataRegistry.SetValue("SourceTON", this.advancedForm.SourceTON);
             Application.UserAppDataRegistry.SetValue("SourceNPI", this.advancedForm.SourceNPI);
             Application.UserAppDataRegistry.SetValue("DestinationTON", this.advancedForm.DestinationTON);
