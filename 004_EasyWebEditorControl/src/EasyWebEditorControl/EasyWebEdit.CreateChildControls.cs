@@ -1498,7 +1498,7 @@ namespace EasyWebEditorControl
             }
             if (rightToLeft == true)
             {
-                EditorDIV.Attributes["dir"] = "rtl".ToString();
+                EditorDIV.Attributes["dir"] = "rtl";
             }
             EditorDIV.Attributes["style"] = "padding: 5px; HEIGHT: " + Height + "; WIDTH: 100%; OVERFLOW-Y: auto; OVERFLOW-X: auto;"
                 + "BACKGROUND-COLOR: white; BORDER-WIDTH: 2px; BORDER-STYLE: inset; SCROLLBAR-FACE-COLOR: "

@@ -70,7 +70,7 @@ namespace EasyWebEditorControl
 			System.Web.UI.WebControls.ListItem currentItem;
 
 			if (Enabled == true) {
-				styleDropDown.Attributes.Add("onChange", "setActiveEditor('" + activeEditor + "');" + @EditorDIV.ClientID + "saveCurrentState();cmdExec('formatBlock',this[this.selectedIndex].value);" + @EditorDIV.ClientID + "saveCurrentState();");
+				styleDropDown.Attributes.Add("onChange", "setActiveEditor('" + activeEditor + "');" + EditorDIV.ClientID + "saveCurrentState();cmdExec('formatBlock',this[this.selectedIndex].value);" + EditorDIV.ClientID + "saveCurrentState();");
 			}
 			else {
 				styleDropDown.Attributes.Add("onChange", "");
@@ -98,7 +98,7 @@ namespace EasyWebEditorControl
 			int ctr;
 			System.Web.UI.WebControls.ListItem currentItem;
 			if (Enabled == true) {
-				fontDropDown.Attributes.Add("onChange", "setActiveEditor('" + activeEditor + "');" + @EditorDIV.ClientID + "saveCurrentState();cmdExec('fontname',this[this.selectedIndex].value);" + @EditorDIV.ClientID + "saveCurrentState();");
+				fontDropDown.Attributes.Add("onChange", "setActiveEditor('" + activeEditor + "');" + EditorDIV.ClientID + "saveCurrentState();cmdExec('fontname',this[this.selectedIndex].value);" + EditorDIV.ClientID + "saveCurrentState();");
 			}
 			else {
 				fontDropDown.Attributes.Add("onChange", "");
@@ -129,7 +129,7 @@ namespace EasyWebEditorControl
 			System.Web.UI.WebControls.ListItem currentItem;
 
 			if (Enabled == true) {
-				sizeDropDown.Attributes.Add("onChange", "setActiveEditor('" + activeEditor + "');" + @EditorDIV.ClientID + "saveCurrentState();cmdExec('fontsize',this[this.selectedIndex].value);" + @EditorDIV.ClientID + "saveCurrentState();");
+				sizeDropDown.Attributes.Add("onChange", "setActiveEditor('" + activeEditor + "');" + EditorDIV.ClientID + "saveCurrentState();cmdExec('fontsize',this[this.selectedIndex].value);" + EditorDIV.ClientID + "saveCurrentState();");
 			}
 			else {
 				sizeDropDown.Attributes.Add("onChange", "");

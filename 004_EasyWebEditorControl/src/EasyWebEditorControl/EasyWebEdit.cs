@@ -445,8 +445,8 @@ namespace EasyWebEditorControl
 		set {
 			 rightToLeft = value; 
 			 EditorDIV.Attributes.Remove("dir");
-			 if(value == true) EditorDIV.Attributes["dir"] = "rtl".ToString();
-			 else EditorDIV.Attributes["dir"] = "ltr".ToString();
+			 if(value == true) EditorDIV.Attributes["dir"] = "rtl";
+			 else EditorDIV.Attributes["dir"] = "ltr";
 			} 
 		get { return rightToLeft; }
 		}
