@@ -42,7 +42,7 @@ namespace SmppReceiver
         private Label label6;
         private Label label7;
         private Label label8;
-        private Label Text2;
+        private Label label9;
         private LinkLabel linkLabel1;
         private ListView listView;
         private Timer Timer1;
@@ -95,7 +95,7 @@ namespace SmppReceiver
             this.label4 = new System.Windows.Forms.Label();
             this.label3 = new System.Windows.Forms.Label();
             this.textPassword = new System.Windows.Forms.TextBox();
-            this.Text2 = new System.Windows.Forms.Label();
+            this.label9 = new System.Windows.Forms.Label();
             this.textSystemID = new System.Windows.Forms.TextBox();
             this.textServer = new System.Windows.Forms.TextBox();
             this.label2 = new System.Windows.Forms.Label();
@@ -120,93 +120,93 @@ namespace SmppReceiver
             this.groupBox2.SuspendLayout();
             this.groupBox3.SuspendLayout();
             base.SuspendLayout();
-            this.groupBox1.Controls.AddRange(new System.Windows.Forms.Control[] { this.buttonAdvanced, this.buttonDisconnect, this.buttonConnect, this.textSystemType, this.textServerPort, this.label4, this.label3, this.textPassword, this.Text2, this.textSystemID, this.textServer, this.label2, this.label1 });
+            this.groupBox1.Controls.AddRange(new System.Windows.Forms.Control[] { this.buttonAdvanced, this.buttonDisconnect, this.buttonConnect, this.textSystemType, this.textServerPort, this.label4, this.label3, this.textPassword, this.label9, this.textSystemID, this.textServer, this.label2, this.label1 });
             this.groupBox1.Location = new System.Drawing.Point(8, 8);
             this.groupBox1.Name = "groupBox1";
-            this.groupBox1.Size = new System.Drawing.Size(608, 0x70);
+            this.groupBox1.Size = new System.Drawing.Size(608, 112);
             this.groupBox1.TabIndex = 0;
             this.groupBox1.TabStop = false;
             this.groupBox1.Text = "Connection";
-            this.buttonAdvanced.Location = new System.Drawing.Point(0xfc, 80);
+            this.buttonAdvanced.Location = new System.Drawing.Point(252, 80);
             this.buttonAdvanced.Name = "buttonAdvanced";
-            this.buttonAdvanced.Size = new System.Drawing.Size(80, 0x15);
+            this.buttonAdvanced.Size = new System.Drawing.Size(80, 21);
             this.buttonAdvanced.TabIndex = 13;
             this.buttonAdvanced.Text = "&Advanced...";
-            this.buttonAdvanced.Click += new System.EventHandler(this.button3_Click);
+            this.buttonAdvanced.Click += new System.EventHandler(this.buttonAdvanced_Click);
             this.buttonDisconnect.Enabled = false;
             this.buttonDisconnect.Location = new System.Drawing.Point(170, 80);
             this.buttonDisconnect.Name = "buttonDisconnect";
-            this.buttonDisconnect.Size = new System.Drawing.Size(80, 0x15);
+            this.buttonDisconnect.Size = new System.Drawing.Size(80, 21);
             this.buttonDisconnect.TabIndex = 12;
             this.buttonDisconnect.Text = "&Disconnect";
             this.buttonDisconnect.Click += new System.EventHandler(this.buttonDisconnect_Click);
-            this.buttonConnect.Location = new System.Drawing.Point(0x58, 80);
+            this.buttonConnect.Location = new System.Drawing.Point(88, 80);
             this.buttonConnect.Name = "buttonConnect";
-            this.buttonConnect.Size = new System.Drawing.Size(80, 0x15);
+            this.buttonConnect.Size = new System.Drawing.Size(80, 21);
             this.buttonConnect.TabIndex = 11;
             this.buttonConnect.Text = "&Connect";
             this.buttonConnect.Click += new System.EventHandler(this.buttonConnect_Click);
-            this.textSystemType.Location = new System.Drawing.Point(520, 0x30);
+            this.textSystemType.Location = new System.Drawing.Point(520, 48);
             this.textSystemType.Name = "textSystemType";
             this.textSystemType.Size = new System.Drawing.Size(80, 20);
             this.textSystemType.TabIndex = 10;
             this.textSystemType.Text = "";
-            this.textServerPort.Location = new System.Drawing.Point(520, 0x18);
+            this.textServerPort.Location = new System.Drawing.Point(520, 24);
             this.textServerPort.Name = "textServerPort";
             this.textServerPort.Size = new System.Drawing.Size(80, 20);
             this.textServerPort.TabIndex = 4;
             this.textServerPort.Text = "";
-            this.label4.Location = new System.Drawing.Point(0x1a8, 0x33);
+            this.label4.Location = new System.Drawing.Point(424, 51);
             this.label4.Name = "label4";
-            this.label4.Size = new System.Drawing.Size(80, 0x10);
+            this.label4.Size = new System.Drawing.Size(80, 16);
             this.label4.TabIndex = 9;
             this.label4.Text = "System &Type:";
-            this.label3.Location = new System.Drawing.Point(0x1a8, 0x1a);
+            this.label3.Location = new System.Drawing.Point(424, 26);
             this.label3.Name = "label3";
-            this.label3.Size = new System.Drawing.Size(0x58, 0x10);
+            this.label3.Size = new System.Drawing.Size(88, 16);
             this.label3.TabIndex = 3;
             this.label3.Text = "Server &Port:";
-            this.textPassword.Location = new System.Drawing.Point(280, 0x30);
+            this.textPassword.Location = new System.Drawing.Point(280, 48);
             this.textPassword.Name = "textPassword";
             this.textPassword.PasswordChar = '*';
-            this.textPassword.Size = new System.Drawing.Size(0x70, 20);
+            this.textPassword.Size = new System.Drawing.Size(112, 20);
             this.textPassword.TabIndex = 8;
             this.textPassword.Text = "";
-            this.Text2.Location = new System.Drawing.Point(0xe1, 0x33);
-            this.Text2.Name = "Text2";
-            this.Text2.Size = new System.Drawing.Size(0x58, 0x10);
-            this.Text2.TabIndex = 7;
-            this.Text2.Text = "Pass&word:";
-            this.textSystemID.Location = new System.Drawing.Point(0x58, 0x30);
+            this.label9.Location = new System.Drawing.Point(225, 51);
+            this.label9.Name = "label9";
+            this.label9.Size = new System.Drawing.Size(88, 16);
+            this.label9.TabIndex = 7;
+            this.label9.Text = "Pass&word:";
+            this.textSystemID.Location = new System.Drawing.Point(88, 48);
             this.textSystemID.Name = "textSystemID";
-            this.textSystemID.Size = new System.Drawing.Size(0x70, 20);
+            this.textSystemID.Size = new System.Drawing.Size(112, 20);
             this.textSystemID.TabIndex = 6;
             this.textSystemID.Text = "";
-            this.textServer.Location = new System.Drawing.Point(0x58, 0x18);
+            this.textServer.Location = new System.Drawing.Point(88, 24);
             this.textServer.Name = "textServer";
-            this.textServer.Size = new System.Drawing.Size(0x130, 20);
+            this.textServer.Size = new System.Drawing.Size(304, 20);
             this.textServer.TabIndex = 2;
             this.textServer.Text = "";
-            this.label2.Location = new System.Drawing.Point(0x10, 0x33);
+            this.label2.Location = new System.Drawing.Point(16, 51);
             this.label2.Name = "label2";
-            this.label2.Size = new System.Drawing.Size(0x40, 0x10);
+            this.label2.Size = new System.Drawing.Size(64, 16);
             this.label2.TabIndex = 5;
             this.label2.Text = "System &ID:";
-            this.label1.Location = new System.Drawing.Point(0x10, 0x1a);
+            this.label1.Location = new System.Drawing.Point(16, 26);
             this.label1.Name = "label1";
-            this.label1.Size = new System.Drawing.Size(0x40, 0x10);
+            this.label1.Size = new System.Drawing.Size(64, 16);
             this.label1.TabIndex = 1;
             this.label1.Text = "&Server:";
             this.groupBox2.Controls.AddRange(new System.Windows.Forms.Control[] { this.buttonClear, this.listView });
-            this.groupBox2.Location = new System.Drawing.Point(8, 0x7d);
+            this.groupBox2.Location = new System.Drawing.Point(8, 125);
             this.groupBox2.Name = "groupBox2";
-            this.groupBox2.Size = new System.Drawing.Size(608, 0xd3);
+            this.groupBox2.Size = new System.Drawing.Size(608, 211);
             this.groupBox2.TabIndex = 1;
             this.groupBox2.TabStop = false;
             this.groupBox2.Text = "Received Messages";
-            this.buttonClear.Location = new System.Drawing.Point(0x58, 180);
+            this.buttonClear.Location = new System.Drawing.Point(88, 180);
             this.buttonClear.Name = "buttonClear";
-            this.buttonClear.Size = new System.Drawing.Size(80, 0x15);
+            this.buttonClear.Size = new System.Drawing.Size(80, 21);
             this.buttonClear.TabIndex = 15;
             this.buttonClear.Text = "C&lear List";
             this.buttonClear.Click += new System.EventHandler(this.buttonClear_Click);
@@ -215,9 +215,9 @@ namespace SmppReceiver
             this.listView.FullRowSelect = true;
             this.listView.GridLines = true;
             this.listView.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Nonclickable;
-            this.listView.Location = new System.Drawing.Point(0x58, 0x18);
+            this.listView.Location = new System.Drawing.Point(88, 24);
             this.listView.Name = "listView";
-            this.listView.Size = new System.Drawing.Size(0x200, 0x98);
+            this.listView.Size = new System.Drawing.Size(512, 152);
             this.listView.TabIndex = 14;
             this.listView.View = System.Windows.Forms.View.Details;
             this.columnHeader1.Text = "Sender";
@@ -225,63 +225,63 @@ namespace SmppReceiver
             this.columnHeader2.Text = "Time";
             this.columnHeader2.Width = 150;
             this.columnHeader3.Text = "Message";
-            this.columnHeader3.Width = 0x4b0;
+            this.columnHeader3.Width = 1200;
             this.groupBox3.Controls.AddRange(new System.Windows.Forms.Control[] { this.buttonView, this.textLogFile, this.textResult, this.label6, this.label5 });
-            this.groupBox3.Location = new System.Drawing.Point(8, 0x150);
+            this.groupBox3.Location = new System.Drawing.Point(8, 336);
             this.groupBox3.Name = "groupBox3";
             this.groupBox3.Size = new System.Drawing.Size(608, 80);
             this.groupBox3.TabIndex = 2;
             this.groupBox3.TabStop = false;
             this.groupBox3.Text = "Result and Logging";
-            this.buttonView.Location = new System.Drawing.Point(520, 0x30);
+            this.buttonView.Location = new System.Drawing.Point(520, 48);
             this.buttonView.Name = "buttonView";
-            this.buttonView.Size = new System.Drawing.Size(80, 0x15);
+            this.buttonView.Size = new System.Drawing.Size(80, 21);
             this.buttonView.TabIndex = 20;
             this.buttonView.Text = "&View";
             this.buttonView.Click += new System.EventHandler(this.buttonView_Click);
-            this.textResult.Location = new System.Drawing.Point(0x58, 0x18);
+            this.textResult.Location = new System.Drawing.Point(88, 24);
             this.textResult.Name = "textResult";
             this.textResult.ReadOnly = true;
-            this.textResult.Size = new System.Drawing.Size(0x200, 20);
-            this.textResult.TabIndex = 0x11;
+            this.textResult.Size = new System.Drawing.Size(512, 20);
+            this.textResult.TabIndex = 17;
             this.textResult.Text = "";
-            this.label6.Location = new System.Drawing.Point(0x10, 0x30);
+            this.label6.Location = new System.Drawing.Point(16, 48);
             this.label6.Name = "label6";
-            this.label6.Size = new System.Drawing.Size(0x58, 0x10);
-            this.label6.TabIndex = 0x12;
+            this.label6.Size = new System.Drawing.Size(88, 16);
+            this.label6.TabIndex = 18;
             this.label6.Text = "Lo&gfile:";
-            this.label5.Location = new System.Drawing.Point(0x10, 0x18);
+            this.label5.Location = new System.Drawing.Point(16, 24);
             this.label5.Name = "label5";
-            this.label5.Size = new System.Drawing.Size(80, 0x10);
-            this.label5.TabIndex = 0x10;
+            this.label5.Size = new System.Drawing.Size(80, 16);
+            this.label5.TabIndex = 16;
             this.label5.Text = "&Result:";
-            this.label7.Location = new System.Drawing.Point(0x58, 0x1a0);
+            this.label7.Location = new System.Drawing.Point(88, 416);
             this.label7.Name = "label7";
-            this.label7.Size = new System.Drawing.Size(0x138, 0x10);
+            this.label7.Size = new System.Drawing.Size(312, 16);
             this.label7.TabIndex = 3;
             this.label7.Text = "This demo uses the ActiveXperts SMS and Pager Toolkit, an";
-            this.linkLabel1.Location = new System.Drawing.Point(0x180, 0x1a0);
+            this.linkLabel1.Location = new System.Drawing.Point(384, 416);
             this.linkLabel1.Name = "linkLabel1";
-            this.linkLabel1.Size = new System.Drawing.Size(120, 0x10);
-            this.linkLabel1.TabIndex = 0x15;
+            this.linkLabel1.Size = new System.Drawing.Size(120, 16);
+            this.linkLabel1.TabIndex = 21;
             this.linkLabel1.TabStop = true;
             this.linkLabel1.Text = "ActiveXperts Software";
             this.linkLabel1.LinkClicked += new System.Windows.Forms.LinkLabelLinkClickedEventHandler(this.linkLabel1_LinkClicked);
-            this.label8.Location = new System.Drawing.Point(0x1eb, 0x1a0);
+            this.label8.Location = new System.Drawing.Point(491, 416);
             this.label8.Name = "label8";
-            this.label8.Size = new System.Drawing.Size(0x40, 0x10);
+            this.label8.Size = new System.Drawing.Size(64, 16);
             this.label8.TabIndex = 5;
             this.label8.Text = "product.";
-            this.textLogFile.Location = new System.Drawing.Point(0x58, 0x30);
+            this.textLogFile.Location = new System.Drawing.Point(88, 48);
             this.textLogFile.Name = "textLogFile";
-            this.textLogFile.Size = new System.Drawing.Size(0x1a8, 20);
-            this.textLogFile.TabIndex = 0x13;
+            this.textLogFile.Size = new System.Drawing.Size(424, 20);
+            this.textLogFile.TabIndex = 19;
             this.textLogFile.Text = "";
             this.Timer1.Enabled = false;
-            this.Timer1.Interval = 0x3e8;
+            this.Timer1.Interval = 1000;
             this.Timer1.Tick += new System.EventHandler(this.Timer1_Tick);
             this.AutoScaleBaseSize = new System.Drawing.Size(5, 13);
-            base.ClientSize = new System.Drawing.Size(0x26e, 0x1b0);
+            base.ClientSize = new System.Drawing.Size(622, 432);
             base.Controls.AddRange(new System.Windows.Forms.Control[] { this.label8, this.linkLabel1, this.label7, this.groupBox3, this.groupBox2, this.groupBox1 });
             base.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog;
             base.Icon = (System.Drawing.Icon) manager.GetObject("$this.Icon");
@@ -289,7 +289,7 @@ namespace SmppReceiver
             base.MinimizeBox = false;
             base.Name = "Form1";
             this.Text = "SMPP Receiver Demo - Built with ActiveXperts SMS and Pager Toolkit";
-            base.Closing += new System.ComponentModel.CancelEventHandler(this.Fom1_Closing);
+            base.Closing += new System.ComponentModel.CancelEventHandler(this.Form1_Closing);
             base.Load += new System.EventHandler(this.Form1_Load);
             this.groupBox1.ResumeLayout(false);
             this.groupBox2.ResumeLayout(false);
@@ -303,10 +303,10 @@ namespace SmppReceiver
             Application.Run(new Form1());
         }
 
-        private void button3_Click(object sender, EventArgs e)
+        private void buttonAdvanced_Click(object sender, EventArgs e)
         {
             // Nothing is applied when the dialog closes; buttonConnect_Click reads its fields at
-            // the next connect, and Fom1_Closing saves them.
+            // the next connect, and Form1_Closing saves them.
             this.advancedForm.ShowDialog();
         }
 
@@ -347,7 +347,7 @@ namespace SmppReceiver
             // Connect is called on the UI thread, and the wait cursor covers that call.
             this.Cursor = Cursors.WaitCursor;
             this.objSmpp.Connect();
-            // Only a zero code enables polling and swaps the button states. Code 0x5a64 shows
+            // Only a zero code enables polling and swaps the button states. Code 23140 shows
             // SUCCESS in the result box, but because it is nonzero the form stays disconnected.
             if (this.GetResult() == 0)
             {
@@ -389,7 +389,7 @@ namespace SmppReceiver
             this.Cursor = Cursors.Default;
         }
 
-        private void Fom1_Closing(object sender, CancelEventArgs e)
+        private void Form1_Closing(object sender, CancelEventArgs e)
         {
             // Form1_Load reads back each key written here under the same name.
             Application.UserAppDataRegistry.SetValue("Server", this.textServer.Text);
@@ -410,15 +410,14 @@ namespace SmppReceiver
 
         private int GetResult()
         {
-            int lastError = 0;
-            lastError = this.objSmpp.LastError;
+            int lastError = this.objSmpp.LastError;
             // The error text is always written first and then replaced for the success codes. The
             // box therefore ends up showing either SUCCESS or the code with its description.
             this.textResult.Text = "Error " + lastError.ToString() + "  ( " + this.objSmpp.GetErrorDescription(lastError) + " )";
             // Both codes count as success for the display, but the caller gets the raw code. A 0
-            // returns 0, while 0x5a64 returns nonzero, so it stops both connect and the polling
+            // returns 0, while 23140 returns nonzero, so it stops both connect and the polling
             // loop.
-            if ((lastError == 0x5a64) || (lastError == 0))
+            if ((lastError == 23140) || (lastError == 0))
             {
                 this.textResult.Text = "SUCCESS";
             }

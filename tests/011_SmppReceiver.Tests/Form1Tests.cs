@@ -51,7 +51,7 @@ public class Form1Tests
         Run(f, "buttonDisconnect_Click");
         Assert.True(Get<Button>(f, "buttonConnect").Enabled);
         Get<Form2>(f, "advancedForm").SourceTON = 5;
-        Run(f, "Fom1_Closing", new CancelEventArgs());
+        Run(f, "Form1_Closing", new CancelEventArgs());
         var g = Open();
         Assert.Equal("smpp.provider.example", Get<TextBox>(g, "textServer").Text);
         Assert.Equal(5, Get<Form2>(g, "advancedForm").SourceTON);
