@@ -154,7 +154,7 @@ Public Class Form1
 
         ' Flash is checked last, so it wins over Multi. For example, Unicode, Multi and Flash all
         ' set gives asMESSAGETYPE_UNICODE_FLASH.
-        If options1Form.Unicde = True Then
+        If options1Form.Unicode = True Then
             msgType = objConstants.asMESSAGETYPE_UNICODE
 
             If options1Form.Multi = True Then
@@ -166,7 +166,7 @@ Public Class Form1
             End If
         End If
 
-        If options1Form.Unicde = False Then
+        If options1Form.Unicode = False Then
             msgType = objConstants.asMESSAGETYPE_TEXT
 
             If options1Form.Multi = True Then
@@ -213,7 +213,7 @@ Public Class Form1
         End If
 
         ' Storage and DeleteAfterReceive must be set before Receive is called.
-        objGsmIn.Storage = CInt(options2Form.Storage)
+        objGsmIn.Storage = options2Form.Storage
 
         If options2Form.Delete = True Then
             objGsmIn.DeleteAfterReceive = 1
@@ -229,8 +229,8 @@ Public Class Form1
             ' Each message is added before GetNextMessage advances, and the loop stops at the
             ' first nonzero LastError.
             While objGsmIn.LastError = 0
-                Dim nnn As ListViewItem = listView.Items.Add(objGsmIn.MessageSender)
-                nnn.SubItems.Add(objGsmIn.MessageData)
+                Dim item As ListViewItem = listView.Items.Add(objGsmIn.MessageSender)
+                item.SubItems.Add(objGsmIn.MessageData)
                 objGsmIn.GetNextMessage()
             End While
 

@@ -17,7 +17,7 @@ Public Class Form2
         Me.Controls.AddRange(New Control() {checkUnicode, checkMulti, checkFlash, buttonOK})
     End Sub
 
-    Public ReadOnly Property Unicde() As Boolean
+    Public ReadOnly Property Unicode() As Boolean
         Get
             Return checkUnicode.Checked
         End Get
