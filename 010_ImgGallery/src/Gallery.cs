@@ -44,8 +44,7 @@ namespace ImgGallery
             //Get the list of galleries from the xml file.
             XmlDataDocument xmlDataDoc = new XmlDataDocument();
             xmlDataDoc.DataSet.ReadXml(_galleryDefinition);
-            DataSet x = xmlDataDoc.DataSet;
-            return x;
+            return xmlDataDoc.DataSet;
         }
 
         /// <summary>
