@@ -81,7 +81,7 @@ namespace Cpanel
 		dr["filename"] = fileInfo.Name;
 		dr["size"] = (int)(fileInfo.Length/1024);
 		dr["type"] = "1";
-		dr["modified"] = DateTime.Parse((fileInfo.LastWriteTime).ToString()).ToString("MM/dd/yyyy h:mm tt");
+		dr["modified"] = fileInfo.LastWriteTime.ToString("MM/dd/yyyy h:mm tt");
         dt.Rows.Add(dr);
         
       }
@@ -398,17 +398,17 @@ namespace Cpanel
 
 
 
-      for (int inDex=0;inDex<dgFile.Columns.Count;inDex++)
+      for (int index=0;index<dgFile.Columns.Count;index++)
       {
 
-        if (dgFile.Columns[inDex].SortExpression.Trim().Equals(e.SortExpression.Trim()))
+        if (dgFile.Columns[index].SortExpression.Trim().Equals(e.SortExpression.Trim()))
         {
 
           if (this.ViewState["SortBy"].ToString().Trim().Equals("ASC"))
-            dgFile.Columns[inDex].HeaderText = dgFile.Columns[inDex].HeaderText 
+            dgFile.Columns[index].HeaderText = dgFile.Columns[index].HeaderText 
               + "<span style='font-family:webdings;'>5</span>";
           else
-            dgFile.Columns[inDex].HeaderText = dgFile.Columns[inDex].HeaderText 
+            dgFile.Columns[index].HeaderText = dgFile.Columns[index].HeaderText 
               + "<span style='font-family:webdings;'>6</span>";
         }
         
