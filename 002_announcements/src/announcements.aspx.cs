@@ -16,17 +16,17 @@ namespace announcements
             this.Load += new System.EventHandler(Page_Load);
         }
 
-        protected virtual TextBox txtName { get; set; }
+        protected TextBox txtName;
 
-        protected virtual RequiredFieldValidator validNameRequired { get; set; }
+        protected RequiredFieldValidator validNameRequired;
 
-        protected virtual TextBox txtMessage { get; set; }
+        protected TextBox txtMessage;
 
-        protected virtual RequiredFieldValidator validMessageRequired { get; set; }
+        protected RequiredFieldValidator validMessageRequired;
 
-        protected virtual Button btnSignAnnouncements { get; set; }
+        protected Button btnSignAnnouncements;
 
-        protected virtual Repeater AnnouncementsEntryRepeater { get; set; }
+        protected Repeater AnnouncementsEntryRepeater;
 
         private void Page_Load(object sender, System.EventArgs e)
         {
@@ -72,9 +72,9 @@ namespace announcements
             this.Init += new System.EventHandler(Page_Init);
         }
 
-        protected virtual Button btnClearAnnouncements { get; set; }
+        protected Button btnClearAnnouncements;
 
-        protected virtual Label lblAnnouncementsCleared { get; set; }
+        protected Label lblAnnouncementsCleared;
 
         private void Page_Load(object sender, System.EventArgs e)
         {
